@@ -94,11 +94,11 @@ Public Class Updater
             'Neue Version des XStreamLoaders holen
             Try
 
-                File.Delete(System.Environment.CurrentDirectory & ".\X-StreamLoader.exe")
+                File.Delete(System.Environment.CurrentDirectory & "\X-StreamLoader.exe")
                 My.Computer.Network.DownloadFile("https://update-server.example/download/X-StreamLoader.exe", System.Environment.CurrentDirectory & "\X-StreamLoader.exe")
 
                 Dim strPathToExe As String
-                strPathToExe = System.Environment.CurrentDirectory & ".\X-StreamLoader.exe"
+                strPathToExe = System.Environment.CurrentDirectory & "\X-StreamLoader.exe"
                 btnworking.Visible = False
                 btnStartUpdate.Visible = False
                 btnStartProgram.Visible = True
@@ -118,7 +118,7 @@ Public Class Updater
     Private Sub btnStartProgram_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStartProgram.Click
         Try
             Dim strPathToExe As String
-            strPathToExe = System.Environment.CurrentDirectory & ".\X-StreamLoader.exe"
+            strPathToExe = System.Environment.CurrentDirectory & "\X-StreamLoader.exe"
             Process.Start(strPathToExe)
 
             Me.Close()
