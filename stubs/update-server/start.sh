@@ -5,10 +5,10 @@
 set -e
 cd "$(dirname "$0")"
 grep -q ' update-server.example$' /etc/hosts || echo '127.0.0.1 update-server.example' >> /etc/hosts
-if [ ! -f server.key ]; then
+if [ ! -f /etc/ssl/private/update-server.key ]; then
     openssl req -x509 -newkey rsa:2048 -nodes -days 3650 -subj /CN=update-server.example \
-        -addext subjectAltName=DNS:update-server.example -keyout server.key -out server.crt
-    cp server.crt /usr/local/share/ca-certificates/update-server.crt
+        -addext subjectAltName=DNS:update-server.example -keyout /etc/ssl/private/update-server.key \
+        -out /usr/local/share/ca-certificates/update-server.crt
     update-ca-certificates
 fi
 dotnet build ../X-StreamLoader -o www/download
