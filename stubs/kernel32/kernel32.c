@@ -59,7 +59,6 @@ int GetPrivateProfileStringA(const char *section, const char *key, const char *d
             break;
         }
     }
-    if (size <= 0) { if (f) fclose(f); return 0; }
     length = (int)strlen(found);
     if (length > size - 1) length = size - 1;
     memcpy(buffer, found, length);
@@ -81,13 +80,10 @@ int WritePrivateProfileStringA(const char *section, const char *key, const char 
         if ((name = section_of(copy))) {
             if (in_section && !done) { fprintf(mem, "%s=%s\n", key, value); done = 1; }
             in_section = !strcasecmp(name, section);
-        } else if (in_section && !done) {
-            strcpy(copy, line);
-            if ((name = key_of(copy, &old)) && !strcasecmp(name, key)) {
-                fprintf(mem, "%s=%s\n", key, value);
-                done = 1;
-                continue;
-            }
+        } else if (in_section && !done && (name = key_of(copy, &old)) && !strcasecmp(name, key)) {
+            fprintf(mem, "%s=%s\n", key, value);
+            done = 1;
+            continue;
         }
         fputs(line, mem);
         if (line[strlen(line) - 1] != '\n') fputc('\n', mem);
