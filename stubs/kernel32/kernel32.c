@@ -46,14 +46,13 @@ static char *key_of(char *line, char **value)
 int GetPrivateProfileStringA(const char *section, const char *key, const char *def,
                              char *buffer, int size, const char *file)
 {
-    char line[4096], copy[4096], *path = unix_path(file), *name, *value;
+    char line[4096], *path = unix_path(file), *name, *value;
     const char *found = def ? def : "";
     int in_section = 0, length;
     FILE *f = fopen(path, "r");
     free(path);
     while (f && fgets(line, sizeof line, f)) {
-        strcpy(copy, line);
-        if ((name = section_of(copy))) in_section = !strcasecmp(name, section);
+        if ((name = section_of(line))) in_section = !strcasecmp(name, section);
         else if (in_section && (name = key_of(line, &value)) && !strcasecmp(name, key)) {
             found = value;
             break;
