@@ -40,19 +40,20 @@ Public Class Updater
             WR = Net.WebRequest.Create("https://update-server.example/update/current_version.txt")
             WE = WR.GetResponse
             SR = New StreamReader(WE.GetResponseStream)
-            Ergebnis = SR.ReadToEnd
+            Ergebnis = SR.ReadToEnd.Trim
+            WE.Close()
 
             lblVersion.Text = "Current Version: " & Ergebnis
 
-            If Ergebnis = localversion Then
+            If New Version(Ergebnis) = New Version(localversion) Then
                 btnStartUpdate.Enabled = False And (Not lblLink.Visible)
             End If
 
-            If Ergebnis < localversion Then
+            If New Version(Ergebnis) < New Version(localversion) Then
                 btnStartUpdate.Enabled = False And (Not lblLink.Visible)
             End If
 
-            If Ergebnis > localversion Then
+            If New Version(Ergebnis) > New Version(localversion) Then
                 lblLink.Visible = True
             End If
 
@@ -89,7 +90,6 @@ Public Class Updater
             Fortschritt.Stop()
             Label1.Text = "100%"
             ProgressBar1.Value = ProgressBar1.Maximum
-            lblUpdateDone.Visible = True
 
             'Neue Version des XStreamLoaders holen
             Try
@@ -103,6 +103,7 @@ Public Class Updater
                 btnStartUpdate.Visible = False
                 btnStartProgram.Visible = True
                 lblError.Visible = False
+                lblUpdateDone.Visible = True
 
             Catch ex As Exception
                 lblError.Visible = True
@@ -123,7 +124,7 @@ Public Class Updater
 
             Me.Close()
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 

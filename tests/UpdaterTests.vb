@@ -6,8 +6,6 @@ Public Class UpdaterTests
     Private ReadOnly served As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..\..\..\..\stubs\update-server\www")
 
     Public Sub New()
-        ' The form leaves its responses open; one program run makes one form, a test run many.
-        Net.ServicePointManager.DefaultConnectionLimit = 100
         Directory.CreateDirectory(folder)
         Environment.CurrentDirectory = folder
     End Sub
@@ -60,7 +58,14 @@ Public Class UpdaterTests
             Assert.Equal("Could not connect to Server..", form.Controls("lblError").Text)
             Assert.False(form.Controls("btnStartUpdate").Enabled)
             form.Close()
+
+            File.WriteAllText(versionFile, "1.10.0")
+            form = Open("1.9.0")
+            Assert.True(form.Controls("lblLink").Visible)
+            Assert.True(form.Controls("btnStartUpdate").Enabled)
+            form.Close()
         Finally
+            File.Delete(versionFile)
             File.Move(versionFile & ".aside", versionFile)
         End Try
     End Sub
