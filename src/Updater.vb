@@ -97,8 +97,6 @@ Public Class Updater
                 File.Delete(System.Environment.CurrentDirectory & "\X-StreamLoader.exe")
                 My.Computer.Network.DownloadFile("https://update-server.example/download/X-StreamLoader.exe", System.Environment.CurrentDirectory & "\X-StreamLoader.exe")
 
-                Dim strPathToExe As String
-                strPathToExe = System.Environment.CurrentDirectory & "\X-StreamLoader.exe"
                 btnworking.Visible = False
                 btnStartUpdate.Visible = False
                 btnStartProgram.Visible = True
