@@ -1,5 +1,3 @@
-Imports System.Security.AccessControl
-Imports Microsoft.VisualBasic.FileIO
 Imports System.IO
 Imports System.Net
 
